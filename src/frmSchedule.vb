@@ -1,0 +1,3 @@
+Public Class frmSchedule
+
+End Class

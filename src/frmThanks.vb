@@ -1,0 +1,3 @@
+Public Class frmThanks
+
+End Class
