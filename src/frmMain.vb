@@ -185,6 +185,7 @@ Public Class frmMain
             If server <> "" Then
                 Dim at As MsgBoxResult = MsgBox(String.Format("Detected the Automate server {0} and location id of {1} in use on this computer. Would you like to use the same settings to deploy to other computers on the network?", server, locationid), vbYesNo, "Select Server")
                 If at = MsgBoxResult.Yes Then
+                    password = TripleDesDecrypt(password)
                     Return True
                 End If
             End If
