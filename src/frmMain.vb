@@ -477,7 +477,7 @@ Public Class frmMain
 
     End Sub
     Private Sub HideOfflineNonInstallableToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HideOfflineNonInstallableToolStripMenuItem.Click
-        If showOffline = True Then
+        If HideOfflineNonInstallableToolStripMenuItem.Checked = False Then
             'Hide Offline/Non-installable computers
             offlineRows.Clear()
             For Each r As DataGridViewRow In dv.Rows
