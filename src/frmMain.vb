@@ -17,6 +17,7 @@ Public Class frmMain
     Dim showOffline As Boolean = True
     Dim offlineRows As New List(Of DataGridViewRow)
     Dim schedule As Date
+    Dim logLock As New Object
 
     Private Function getNeighbors() As MatchCollection
         Dim processList As New List(Of String)
@@ -43,10 +44,11 @@ Public Class frmMain
         psi.CreateNoWindow = True
         p.StartInfo = psi
         p.Start()
-        p.WaitForExit(60000)
         Using reader As System.IO.StreamReader = p.StandardOutput
             output = reader.ReadToEnd
         End Using
+        p.WaitForExit(60000)
+        p.Dispose()
         Return output
     End Function
 
@@ -66,26 +68,28 @@ Public Class frmMain
         Try
             If Not Regex.IsMatch(If(neighbor, ""), "^[A-Za-z0-9._$-]+$") OrElse Not Regex.IsMatch(If(server, ""), "^https?://[A-Za-z0-9.:/_-]+$") Then
                 If RowIndex >= 0 Then
-                    dv.Rows(RowIndex).Cells("Note").Value = "Invalid computer or server name."
+                    Invoke(Sub() dv.Rows(RowIndex).Cells("Note").Value = "Invalid computer or server name.")
                 End If
                 Return False
             End If
-            If RowIndex > 0 Then
-                For Each r As DataGridViewRow In dv.SelectedRows
-                    r.Selected = False
-                Next
-                dv.Rows(RowIndex).Selected = True
+            If RowIndex >= 0 Then
+                Invoke(Sub()
+                           For Each r As DataGridViewRow In dv.SelectedRows
+                               r.Selected = False
+                           Next
+                           dv.Rows(RowIndex).Selected = True
+                       End Sub)
             End If
             If checkForLtsvcFile(neighbor) Then
                 If RowIndex >= 0 Then
-                    dv.Rows(RowIndex).Cells("Note").Value = "LTService exists; performing uninstall."
+                    Invoke(Sub() dv.Rows(RowIndex).Cells("Note").Value = "LTService exists; performing uninstall.")
                 End If
                 uninstall(neighbor, RowIndex)
 
             End If
             If checkForLtsvcFile(neighbor) Then
                 If RowIndex >= 0 Then
-                    dv.Rows(RowIndex).Cells("Note").Value = "The uninstall wasn't successful."
+                    Invoke(Sub() dv.Rows(RowIndex).Cells("Note").Value = "The uninstall wasn't successful.")
                 End If
                 Return False
             End If
@@ -93,7 +97,7 @@ Public Class frmMain
             Application.DoEvents()
 
             If RowIndex >= 0 Then
-                dv.Rows(RowIndex).Cells("Note").Value = "Performing install."
+                Invoke(Sub() dv.Rows(RowIndex).Cells("Note").Value = "Performing install.")
             End If
 
             'copy file locally so msiexe.exe does not have to be downloaded. Potentially faster.
@@ -101,18 +105,17 @@ Public Class frmMain
 
             'We can't get the exit code from psexec when interactive, so run msiexec on the remote computer through the downloaded psexec.exe.
             Dim cmd As String = String.Format("\\{0} -accepteula -n 3 -s cmd /c msiexec.exe /i \\{0}\c$\Windows\temp\agent_install.msi SERVERADDRESS='{1}' SERVERPASS='{2}' LOCATION='{3}' /qn /norestart", neighbor, server, password, locationid)
-            MsgBox(cmd)
             log(getCmd("c:\windows\temp\psexec.exe", cmd))
 
 
             If checkForLtsvcFile(neighbor) Then
                 If RowIndex >= 0 Then
-                    dv.Rows(RowIndex).Cells("Note").Value = "Install initiated and LTService exists.."
+                    Invoke(Sub() dv.Rows(RowIndex).Cells("Note").Value = "Install initiated and LTService exists..")
                 End If
                 Return True
             Else
                 If RowIndex >= 0 Then
-                    dv.Rows(RowIndex).Cells("Note").Value = "Install ran but not successful."
+                    Invoke(Sub() dv.Rows(RowIndex).Cells("Note").Value = "Install ran but not successful.")
                 End If
                 Return False
             End If
@@ -127,13 +130,13 @@ Public Class frmMain
     Private Function uninstall(neighbor As String, Optional RowIndex As Integer = -1) As Boolean
         Try
             If RowIndex >= 0 Then
-                dv.Rows(RowIndex).Cells("Note").Value = "Performing uninstall."
+                Invoke(Sub() dv.Rows(RowIndex).Cells("Note").Value = "Performing uninstall.")
             End If
             'Do the silent uninstall.
             My.Computer.FileSystem.CopyFile("c:\windows\temp\agent_uninstall.exe", "\\" & neighbor & "\c$\windows\temp\agent_uninstall.exe", True)
             log(getCmd("c:\windows\temp\psexec.exe", "\\" & neighbor & " -accepteula -n 3 -s \\" & neighbor & "\c$\windows\temp\agent_uninstall.exe /s"))
             If RowIndex >= 0 Then
-                dv.Rows(RowIndex).Cells("Note").Value = "Uninstall started."
+                Invoke(Sub() dv.Rows(RowIndex).Cells("Note").Value = "Uninstall started.")
             End If
             'Wait for it to finish.
             For i As Integer = 0 To 9
@@ -220,11 +223,12 @@ Public Class frmMain
 
         Dim matches As MatchCollection
         Try
-            lblStatus.Text = "Scanning..."
+            starttime = Now()
+            Invoke(Sub() lblStatus.Text = "Scanning...")
             matches = getNeighbors()
             If matches Is Nothing OrElse matches.Count = 0 Then
                 MsgBox("There were no computers found on the network. If this is a domain controller, that means that dsquery returned no computer names. Otherwise, the command 'net view' returned no computer names.", vbOKOnly + vbExclamation, "No computers found")
-                butInstall.Enabled = False
+                Invoke(Sub() butInstall.Enabled = False)
                 Return
             End If
             For Each m As Match In matches
@@ -279,14 +283,14 @@ Public Class frmMain
             Next
 
             If tempItems.Count > 0 Then
-                dv.Rows.AddRange(tempItems.ToArray())
+                Invoke(Sub() dv.Rows.AddRange(tempItems.ToArray()))
             End If
-            Me.Text = "Automate Deployment Tool - Done! " & tempItems.Count & " computer(s) found."
+            Invoke(Sub() Me.Text = "Automate Deployment Tool - Done! " & tempItems.Count & " computer(s) found.")
             Dim secs As Integer = CInt((DateTime.Now - starttime).TotalSeconds)
             log(String.Format("Found {0} computers in {1} seconds.", tempItems.Count, secs))
-            lblStatus.Text = String.Format("Found {0} computers in {1} seconds.", tempItems.Count, secs)
+            Invoke(Sub() lblStatus.Text = String.Format("Found {0} computers in {1} seconds.", tempItems.Count, secs))
             offlineRows.Clear()
-            HideOfflineNonInstallableToolStripMenuItem.Checked = False
+            Invoke(Sub() HideOfflineNonInstallableToolStripMenuItem.Checked = False)
         Catch ex As Exception
             MsgBox("Error adding computers to the list." & vbCrLf & ex.Message, vbCritical + vbOKOnly, "Error")
         End Try
@@ -357,6 +361,9 @@ Public Class frmMain
 
             End If
         Next
+        Do While installThread1.IsAlive Or installThread2.IsAlive Or installThread3.IsAlive
+            Application.DoEvents()
+        Loop
         dv.ReadOnly = False
         butInstall.Enabled = True
     End Sub
@@ -386,7 +393,9 @@ Public Class frmMain
         Next
     End Sub
     Private Sub log(Message As String)
-        My.Computer.FileSystem.WriteAllText("deployment_log.txt", DateTime.Now & " - " & Message & vbCrLf, True)
+        SyncLock logLock
+            My.Computer.FileSystem.WriteAllText("deployment_log.txt", DateTime.Now & " - " & Message & vbCrLf, True)
+        End SyncLock
     End Sub
     Private Sub Snooze(seconds As Integer)
 

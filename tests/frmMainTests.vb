@@ -20,10 +20,26 @@ Public Class frmMainTests
         Return GetType(frmMain).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, args)
     End Function
 
-    Private Shared Function Scanned(Optional domainController As Boolean = False) As frmMain
+    ' Refresh List, as a user clicks it: the list is built on its own thread while this one, the form's, pumps messages.
+    Private Shared Sub Refresh(f As frmMain)
+        f.RefreshListToolStripMenuItem.PerformClick()
+        Dim listThread As Threading.Thread = GetType(frmMain).GetField("listThread", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+        Do While listThread.IsAlive
+            Application.DoEvents()
+        Loop
+    End Sub
+
+    ' A form with its window made, as on the screen, and the list built.
+    Private Shared Function Scanned(Optional domainController As Boolean = False, Optional threads As List(Of Threading.Thread) = Nothing) As frmMain
         LayOutNetwork(domainController)
         Dim f As New frmMain
-        CallPrivate(f, "buildList")
+        Assert.NotEqual(IntPtr.Zero, f.Handle)
+        If threads IsNot Nothing Then
+            AddHandler f.dv.RowsAdded, Sub() threads.Add(Threading.Thread.CurrentThread)
+            AddHandler f.dv.CellValueChanged, Sub() threads.Add(Threading.Thread.CurrentThread)
+            AddHandler f.lblStatus.TextChanged, Sub() threads.Add(Threading.Thread.CurrentThread)
+        End If
+        Refresh(f)
         Return f
     End Function
 
@@ -43,7 +59,8 @@ Public Class frmMainTests
     <InlineData(False)>
     <InlineData(True)>
     Public Sub RefreshListFindsTheComputersAndWhatEachCanTake(domainController As Boolean)
-        Dim f As frmMain = Scanned(domainController)
+        Dim threads As New List(Of Threading.Thread)
+        Dim f As frmMain = Scanned(domainController, threads)
         Assert.Equal({"localhost", "127.0.0.2", "127.0.0.3", "offline-pc (offline)"}, Column(f, "ComputerName"))
         Assert.Equal({1, 1, 0, Nothing}, Column(f, "LTInstallable"))
         Assert.Equal({1, 0, 0, Nothing}, Column(f, "LTInstalled"))
@@ -52,6 +69,15 @@ Public Class frmMainTests
         Assert.Equal(Color.Red, f.dv.Rows(3).DefaultCellStyle.BackColor)
         Assert.StartsWith("Found 4 computers", f.lblStatus.Text)
         Assert.Contains("Found 4 computers", File.ReadAllText("deployment_log.txt"))
+        ' The list thread changes the grid and the status only through the form's own thread.
+        Assert.NotEmpty(threads)
+        Assert.All(threads, Sub(t) Assert.Same(Threading.Thread.CurrentThread, t))
+
+        ' A listing larger than the pipe's buffer is read while the command runs, not after a 60 second wait.
+        File.WriteAllLines("computers", Enumerable.Range(1, 4000).Select(Function(i) "workstation-" & i.ToString("00000") & " no no"))
+        Dim watch As Stopwatch = Stopwatch.StartNew()
+        Assert.Equal(4000, CType(CallPrivate(f, "getNeighbors"), Text.RegularExpressions.MatchCollection).Count)
+        Assert.InRange(watch.Elapsed.TotalSeconds, 0, 30)
     End Sub
 
     <Fact>
@@ -83,21 +109,31 @@ Public Class frmMainTests
 
         ' After a refresh the menu starts unchecked, and its next click hides again.
         f.HideOfflineNonInstallableToolStripMenuItem.PerformClick()
-        f.RefreshListToolStripMenuItem.PerformClick()
-        CType(GetType(frmMain).GetField("listThread", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Threading.Thread).Join()
+        Refresh(f)
         Assert.Equal(4, f.dv.Rows.Count)
         f.HideOfflineNonInstallableToolStripMenuItem.PerformClick()
         Assert.Equal(2, f.dv.Rows.Count)
     End Sub
 
     <Fact>
-    Public Sub UninstallRemovesTheAgentThroughPsexec()
-        Dim f As frmMain = Scanned()
+    Public Sub InstallSelectedReplacesTheOldAgentAndInstallsWithTheSettings()
+        Dim threads As New List(Of Threading.Thread)
+        Dim f As frmMain = Scanned(threads:=threads)
+        For Each setting In {("server", "http://127.0.0.1:8123"), ("password", "s3cret"), ("locationid", 5)}
+            GetType(frmMain).GetField(setting.Item1, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, setting.Item2)
+        Next
+        File.WriteAllText("c:\windows\temp\agent_install.msi", "installer")
         File.WriteAllText("c:\windows\temp\agent_uninstall.exe", "uninstaller")
-        Assert.True(CallPrivate(f, "uninstall", "localhost", 0))
-        Assert.False(File.Exists("\\localhost\c$\windows\ltsvc\ltsvc.exe"))
-        Assert.Equal("Uninstall started.", f.dv.Rows(0).Cells("Note").Value)
+        f.SelectAllToolStripMenuItem.PerformClick()
+        threads.Clear()
+
+        ' Install Selected, to deploy now: it returns when each install has ended.
+        CallPrivate(f, "doTheInstalls")
+        Assert.Equal({"Install initiated and LTService exists..", "Install initiated and LTService exists..", "", ""}, Column(f, "Note"))
+        Assert.True(f.butInstall.Enabled)
         Assert.Contains("agent_uninstall.exe exited on localhost", File.ReadAllText("deployment_log.txt"))
+        Assert.Equal("SERVERADDRESS=http://127.0.0.1:8123" & vbLf & "SERVERPASS=s3cret" & vbLf & "LOCATION=5" & vbLf, File.ReadAllText("\\127.0.0.2\c$\windows\ltsvc\ltsvc.exe"))
+        Assert.All(threads, Sub(t) Assert.Same(Threading.Thread.CurrentThread, t))
     End Sub
 
     <Fact>
