@@ -186,8 +186,8 @@ Public Class frmMain
 
         Try
             If server <> "" Then
-                Dim at As MsgBoxResult = MsgBox(String.Format("Detected the Automate server {0} and location id of {1} in use on this computer. Would you like to use the same settings to deploy to other computers on the network?", server, locationid), vbYesNo, "Select Server")
-                If at = MsgBoxResult.Yes Then
+                Dim answer As MsgBoxResult = MsgBox(String.Format("Detected the Automate server {0} and location id of {1} in use on this computer. Would you like to use the same settings to deploy to other computers on the network?", server, locationid), vbYesNo, "Select Server")
+                If answer = MsgBoxResult.Yes Then
                     password = TripleDesDecrypt(password)
                     Return True
                 End If
@@ -235,48 +235,48 @@ Public Class frmMain
                 neighbor = m.Groups(1).Captures(0).Value
                 Dim R As DataGridViewRow
 
-                Dim Cell1 As DataGridViewCell
-                Dim Cell2 As DataGridViewCell
-                Dim Cell3 As DataGridViewCell
-                Dim Cell4 As DataGridViewCell
-                Dim Cell5 As DataGridViewCell
+                Dim nameCell As DataGridViewCell
+                Dim installableCell As DataGridViewCell
+                Dim installedCell As DataGridViewCell
+                Dim installCell As DataGridViewCell
+                Dim noteCell As DataGridViewCell
                 R = New DataGridViewRow
 
-                Cell1 = New DataGridViewTextBoxCell()
-                Cell2 = New DataGridViewCheckBoxCell()
-                Cell3 = New DataGridViewCheckBoxCell()
-                Cell4 = New DataGridViewCheckBoxCell()
-                Cell5 = New DataGridViewTextBoxCell()
-                Cell1.Value = neighbor
-                Cell5.Value = ""
+                nameCell = New DataGridViewTextBoxCell()
+                installableCell = New DataGridViewCheckBoxCell()
+                installedCell = New DataGridViewCheckBoxCell()
+                installCell = New DataGridViewCheckBoxCell()
+                noteCell = New DataGridViewTextBoxCell()
+                nameCell.Value = neighbor
+                noteCell.Value = ""
 
                 R.Tag = neighbor
 
                 If pingCheck(neighbor) = False Then
-                    Cell1.Value = neighbor & " (offline)"
+                    nameCell.Value = neighbor & " (offline)"
                     R.DefaultCellStyle.BackColor = Color.Red
                 Else
                     'Check for Automate already installed.
                     If checkForLtsvcFile(neighbor) = False Then
-                        Cell3.Value = 0
+                        installedCell.Value = 0
                         If checkShare(neighbor) = False Then
-                            Cell2.Value = 0
+                            installableCell.Value = 0
                             R.ReadOnly = True
-                            Cell4.Value = 0
+                            installCell.Value = 0
                         Else
-                            Cell2.Value = 1
-                            Cell4.Value = 1
+                            installableCell.Value = 1
+                            installCell.Value = 1
                         End If
 
                     Else
-                        Cell2.Value = 1
-                        Cell3.Value = 1
+                        installableCell.Value = 1
+                        installedCell.Value = 1
 
 
                     End If
                 End If
 
-                R.Cells.AddRange(Cell1, Cell2, Cell3, Cell4, Cell5)
+                R.Cells.AddRange(nameCell, installableCell, installedCell, installCell, noteCell)
                 tempItems.Add(R)
 
 
@@ -530,7 +530,7 @@ Public Class frmMain
         Dim key As String = ""
         Dim decryptedData As String = ""
         Try
-            Dim ivString As Byte() = {0, 0, 0, 0, 0, 0, 0, 0}
+            Dim iv As Byte() = {0, 0, 0, 0, 0, 0, 0, 0}
             key = "<encryption key>"
             If inputString Is Nothing Then
                 Throw New ArgumentNullException("inputString")
@@ -545,7 +545,7 @@ Public Class frmMain
                     Dim hash As New LabTechHash
                     hash.ComputeHash(System.Text.Encoding.ASCII.GetBytes(key))
                     triDes.Key = hash.GetDigestBytes()
-                    triDes.IV = ivString
+                    triDes.IV = iv
                     Try
                         Dim plainBytes As Byte() = triDes.CreateDecryptor().TransformFinalBlock(inputData, 0, inputData.Length)
                         decryptedData = System.Text.Encoding.UTF8.GetString(plainBytes)
