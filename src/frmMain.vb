@@ -20,7 +20,6 @@ Public Class frmMain
     Dim logLock As New Object
 
     Private Function getNeighbors() As MatchCollection
-        Dim processList As New List(Of String)
         Dim output As String
         Dim matches As MatchCollection
 
@@ -342,7 +341,7 @@ Public Class frmMain
                 Application.DoEvents()
             Loop
 
-            If CBool(r.Cells("Install").Value = 1 Or r.Cells("Install").Value = True) Then
+            If r.Cells("Install").Value = 1 Or r.Cells("Install").Value = True Then
 
                 Dim threadParams(1) As String
                 threadParams(0) = r.Tag
@@ -461,7 +460,7 @@ Public Class frmMain
         'Header
         For i As Integer = 0 To dv.Columns.Count - 1
             worksheet.Cells(1, i + 1).Style.Font.Bold = True
-            worksheet.Cells(1, i + 1).Value = dv.Columns(i).HeaderText.ToString
+            worksheet.Cells(1, i + 1).Value = dv.Columns(i).HeaderText
         Next
         'Loop through computers
         For i As Integer = 0 To dv.Rows.Count - 1
@@ -505,7 +504,7 @@ Public Class frmMain
             dv.Rows.AddRange(offlineRows.ToArray)
             HideOfflineNonInstallableToolStripMenuItem.Checked = False
             showOffline = True
-            lblStatus.Text = Trim(Split(lblStatus.Text.ToString(), "[").FirstOrDefault())
+            lblStatus.Text = Trim(Split(lblStatus.Text, "[").FirstOrDefault())
 
         End If
     End Sub
@@ -522,9 +521,7 @@ Public Class frmMain
     End Sub
 
     Private Function serverPass(FoundPassword As String) As String
-        Dim decryptedPassword As String
-        decryptedPassword = LabTechCommon.LabTechHash.Decrypt(FoundPassword, "", "<encryption key>")
-        Return decryptedPassword
+        Return LabTechCommon.LabTechHash.Decrypt(FoundPassword, "", "<encryption key>")
     End Function
     Public Function TripleDesDecrypt(ByVal inputString As String) As String
         Dim key As String = ""
