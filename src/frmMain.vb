@@ -55,7 +55,7 @@ Public Class frmMain
         If getServerSettings() = False Then
             butInstall.Enabled = False
         Else
-            MsgBox(String.Format("Got it. Continuing with the Automate server {0}, location id of {1}, and password of {2}.{3}Scanning the network now for available computers which may take up to a minute.", server, locationid, password, vbCrLf & vbCrLf), 0, "Checking for computers")
+            MsgBox(String.Format("Got it. Continuing with the Automate server {0}, location id of {1}, and password of {2}.{3}Scanning the network now for available computers which may take up to a minute.", server, locationid, password, vbCrLf & vbCrLf), vbOKOnly, "Checking for computers")
         End If
 
         listThread.Start()
@@ -196,7 +196,7 @@ Public Class frmMain
             Integer.TryParse(InputBox("Enter the location id to assign the computers to.", "Enter location id", locationid), locationid)
             password = InputBox("Enter the server password, which can be retrieved from a working machine in the registry at HKEY_LOCAL_MACHINE\SOFTWARE\LabTech\Service\ServerPassword. Make sure you enter this correctly as it can not be verified prior to deployment.", "Enter server password", "")
             If Not server.StartsWith("http://") AndAlso Not server.StartsWith("https://") Then
-                MsgBox("The server doesn't appear to be valid. Loading computers as read-only.", 0, "Invalid Server")
+                MsgBox("The server doesn't appear to be valid. Loading computers as read-only.", vbOKOnly, "Invalid Server")
                 Return False
             End If
             If password = "" Then 'No blank passwords.
@@ -305,7 +305,7 @@ Public Class frmMain
         Dim mins As Double = (schedule - Now()).TotalMinutes
         If mins > 0 Then
             tmrSchedule.Enabled = True
-            MsgBox("Scheduling the deployment to occur in " & Math.Ceiling(mins) & " minute(s). Please keep this application open in order for the deployment to occur. Click the 'Install Selected' button again to reschedule or cancel the scheduled deployment.", 0, "Scheduled")
+            MsgBox("Scheduling the deployment to occur in " & Math.Ceiling(mins) & " minute(s). Please keep this application open in order for the deployment to occur. Click the 'Install Selected' button again to reschedule or cancel the scheduled deployment.", vbOKOnly, "Scheduled")
         Else
             doTheInstalls()
         End If
